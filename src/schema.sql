@@ -1,0 +1,24 @@
+-- The tables that the library itself reads or writes.
+CREATE TABLE IF NOT EXISTS CARACTERISTICA_HEADER (
+  cahCodAssunto VARCHAR(8) NOT NULL PRIMARY KEY,
+  cahDenominacao VARCHAR(50),
+  cahIdManutencao SMALLINT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS CARACTERISTICA_DETALHE (
+  cadCodAssunto VARCHAR(8) NOT NULL,
+  cadCodigo VARCHAR(10) NOT NULL,
+  cadDenominacao VARCHAR(250),
+  PRIMARY KEY (cadCodAssunto, cadCodigo)
+);
+
+CREATE TABLE IF NOT EXISTS PARAMETRO_GLOBAL (
+  parGloNroSequencial SMALLINT NOT NULL PRIMARY KEY,
+  parGloConteudoParam VARCHAR(255)
+);
+
+CREATE TABLE IF NOT EXISTS MATRICULA_EXTERNA (
+  mteNroMatrExterno NUMERIC(10) NOT NULL PRIMARY KEY,
+  mteNomeExtenso VARCHAR(60),
+  mteUltSituacao CHAR(1)
+);
