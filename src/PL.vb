@@ -59,6 +59,7 @@ Imports VBLibrary.Events
     Private mvarHelpContextID As Integer
 
     Private mvarMatrInicial As Integer
+    Private mvarCarAux As String = ""
 
     ''' <summary>
     ''' Returns True when every value of pCampo in pTabela looks numeric under the dialect chosen by
@@ -301,6 +302,12 @@ Imports VBLibrary.Events
         End Set
     End Property
 
+    <Browsable(False), DesignerSerializationVisibilityAttribute(DesignerSerializationVisibility.Hidden)> Public WriteOnly Property CarAux() As String
+        Set(ByVal value As String)
+            mvarCarAux = value
+        End Set
+    End Property
+
     <Browsable(False), DesignerSerializationVisibilityAttribute(DesignerSerializationVisibility.Hidden)> Public WriteOnly Property DBClasse() As Short
         Set(ByVal value As Short)
             mvarDBClasse = value
@@ -377,6 +384,63 @@ Imports VBLibrary.Events
             Return mvarCn
         End Get
     End Property
+
+    ''' <summary>
+    ''' Hands the settings to cPLb and shows PList modally. Once it closes, a recorded error raises
+    ''' TrapError, a picked row fills Retorno1-4, and Change tells whether a row was picked.
+    ''' </summary>
+    Public Sub Exibe()
+        Dim fPList As PList
+
+        ' 0 with no order query, 1 code order only, 2 alphabetical only, 3 both.
+        mvarOrdem = 0
+        If mvarSqlOrdCod <> "" Then mvarOrdem = 1
+        If mvarSqlOrdAlfa <> "" Then mvarOrdem = mvarOrdem + 2
+
+        With PListLib.cPLb
+            .CNX = mvarCn
+            .TipoAcesso = mvarDBClasse
+            .Sql = mvarSQL
+            .SqlOrdCod = mvarSqlOrdCod
+            .SqlOrdAlfa = mvarSqlOrdAlfa
+            .Ordem = mvarOrdem
+            .Titulo = mvarTitulo
+            .TituloCol1 = mvarTitCol1
+            .TituloCol2 = mvarTitCol2
+            .TituloCol3 = mvarTitCol3
+            .TituloCol4 = mvarTitCol4
+            .Campo1 = mvarCampo1
+            .Campo2 = mvarCampo2
+            .Campo3 = mvarCampo3
+            .Campo4 = mvarCampo4
+            .Tipo = mvarTipo
+            .CarAux = mvarCarAux
+            .MatrInicial = mvarMatrInicial
+            .ModoSituacao = mvarModoSituacao
+            .BuscaAtivada = (mvarTipo = crEnumTipoPickList.crPLTabelaMatrExterna Or mvarTipo = crEnumTipoPickList.crPLTabelaMatExtRestricao)
+            .OpcHabilitada = mvarPermiteSelecao
+            .Retorno = False
+            .CodErro = 0
+            .DescrErro = ""
+        End With
+
+        fPList = New PList
+        fPList.Show(1, Nothing)
+
+        With PListLib.cPLb
+            If .CodErro <> 0 Then
+                PL.TrapErrorEventDispatcher.Raise(Me, "TrapError", .TipoErro, .CodErro, .DescrErro, .OndeOcorreu)
+            End If
+            If .Retorno Then
+                mvarRet1 = .Campo1
+                mvarRet2 = .Campo2
+                mvarRet3 = .Campo3
+                mvarRet4 = .Campo4
+            End If
+            PL.ChangeEventDispatcher.Raise(Me, "Change", mvarIndice, .Retorno)
+        End With
+
+    End Sub
 
     Protected Overrides Sub UserControl_Initialize_VB6()
         On Error Resume Next
