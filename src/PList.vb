@@ -30,7 +30,7 @@ Friend Class PList
   Private sArgumento As String = "" 'Variavel utilizada no argumento da pesquisa
 
   ''' <summary>
-  ''' Index 0 holds optArgum_001 and index 1 holds optArgum_000.
+  ''' Index 0 holds optArgum_000 and index 1 holds optArgum_001.
   ''' </summary>
   Public optArgum As VBLibrary.VB6ControlArray(Of VBLibrary.VB6OptionButton)
   Public mnuArqOpc As VBLibrary.VB6ControlArray(Of VBLibrary.VB6Menu)
@@ -47,7 +47,7 @@ Friend Class PList
   Protected Overrides Sub InitializeComponents()
     MyBase.ObjectIsInitializing = True
     InitializeComponent()
-    optArgum = New VBLibrary.VB6ControlArray(Of VBLibrary.VB6OptionButton)(New VBLibrary.VB6OptionButton() {optArgum_001, optArgum_000})
+    optArgum = New VBLibrary.VB6ControlArray(Of VBLibrary.VB6OptionButton)(New VBLibrary.VB6OptionButton() {optArgum_000, optArgum_001})
     mnuArqOpc = New VBLibrary.VB6ControlArray(Of VBLibrary.VB6Menu)(New VBLibrary.VB6Menu() {mnuArqOpc_000})
     mnuOrdOpc = New VBLibrary.VB6ControlArray(Of VBLibrary.VB6Menu)(New VBLibrary.VB6Menu() {mnuOrdOpc_000, mnuOrdOpc_001})
     mnuOpcOpc = New VBLibrary.VB6ControlArray(Of VBLibrary.VB6Menu)(New VBLibrary.VB6Menu() {mnuOpcOpc_000, mnuOpcOpc_001, mnuOpcOpc_002})
@@ -151,6 +151,7 @@ Friend Class PList
         ' This branch reads the set twice: once to count rows, then again to fill them. It
         ' pre-adds count + 10 rows, so the ten spare rows stay blank, and Grid1_Click ignores
         ' clicks on them.
+        Grid1.Rows.Clear()
         Grid1.Rows.Add(iCont + 10)
         iCont = 0
         .MontaSet(SqlPkl, -1)
@@ -928,18 +929,18 @@ SErro:
       coll = New DataGridViewTextBoxColumn
       coll.Name = "col3"
       coll.HeaderText = PListLib.cPLb.TituloCol3
-      Grid1.Columns.Add(coll)
+      If pAtualiza = 0 Then Grid1.Columns.Add(coll)
       Grid1.Columns("col3").Width = C3
     End If
     If C4 <> 0 Then
       coll = New DataGridViewTextBoxColumn
       coll.Name = "col4"
       coll.HeaderText = PListLib.cPLb.TituloCol4
-      Grid1.Columns.Add(coll)
+      If pAtualiza = 0 Then Grid1.Columns.Add(coll)
       If C3 <> 0 Then
         Grid1.Columns("col4").Width = C4
       Else
-        Grid1.Columns("col3").Width = C4
+        Grid1.Columns("col4").Width = C4
       End If
     End If
 
@@ -1069,7 +1070,7 @@ SErro:
     Dim argMax As String = ""
     ' The next block starts at the key of the last row shown, using >=, so that row appears again
     ' at the top.
-    If lsArgFim <> "" Then 'tem só olhando referência a matrícula final , veja variável lsArgFim
+    If lsArgFim & "" <> "" Then 'tem só olhando referência a matrícula final , veja variável lsArgFim
       lsArgIni = lsArgFim 'deveríamos fazer preferentemente >lsargfim
       lsArgFim = ""
     End If
@@ -1142,7 +1143,7 @@ SErro:
 
   Private Sub Grid1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Grid1.Click
     ' Skips the placeholder row and the blank spare rows.
-    If Grid1.CurrentCell.Value = "" Then Exit Sub
+    If Grid1.Rows(Grid1.CurrentCell.RowIndex).Cells(0).Value = "" Then Exit Sub
     PListLib.cPLb.Campo1 = Grid1.Rows(Grid1.CurrentCell.RowIndex).Cells(0).Value
     PListLib.cPLb.Campo2 = Grid1.Rows(Grid1.CurrentCell.RowIndex).Cells(1).Value
     ' Campo3 and Campo4 are cleared when their column is absent, so the caller never sees stale
