@@ -205,14 +205,15 @@ Friend Class PList
           .LeProximo()
           iCont = iCont + 1
         Loop
+        iCont = iCont + 1
         Grid1.ResumeLayout()
       End If
 
     End With
 
 SMostraOK:
-    ' In the first branch iCont starts at 1, so 1 means the set gave no row and a placeholder row
-    ' is shown.
+    ' Both branches end with iCont one past the rows read, so 1 means the set gave no row and a
+    ' placeholder row is shown.
     If iCont = 1 Then
       cDef = New DataGridViewRow
       cDef.CreateCells(Grid1)

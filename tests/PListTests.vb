@@ -121,6 +121,10 @@ Imports LanviLor
                                f.txArgumentoCodigo.Text = "1"
                                f.cmdBuscaCodigo.PerformClick()
                                Assert.AreEqual({"101", "102", "115"}, Coluna(f.Grid1, 0))
+                               f.mnuFiltros.PerformClick()
+                               f.txArgumentoCodigo.Text = "210"
+                               f.cmdBuscaCodigo.PerformClick()
+                               Assert.AreEqual({"JARDIM AMERICA - AEROPORTO"}, Coluna(f.Grid1, 1))
                            End Sub)
     End Sub
 
