@@ -115,9 +115,10 @@ Namespace VBLibrary
             End Set
         End Property
 
+        ''' <summary>As in VB6, the menu bar is not part of the inner height.</summary>
         Public ReadOnly Property ScaleHeight As Single
             Get
-                Return ClientSize.Height * 15
+                Return (ClientSize.Height - If(MainMenuStrip Is Nothing, 0, MainMenuStrip.Height)) * 15
             End Get
         End Property
 
