@@ -1143,8 +1143,8 @@ SErro:
   End Sub
 
   Private Sub Grid1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Grid1.Click
-    ' Skips the placeholder row and the blank spare rows.
-    If Grid1.Rows(Grid1.CurrentCell.RowIndex).Cells(0).Value = "" Then Exit Sub
+    ' Skips the placeholder row and the blank spare rows; a numeric code is compared as text.
+    If Grid1.Rows(Grid1.CurrentCell.RowIndex).Cells(0).Value & "" = "" Then Exit Sub
     PListLib.cPLb.Campo1 = Grid1.Rows(Grid1.CurrentCell.RowIndex).Cells(0).Value
     PListLib.cPLb.Campo2 = Grid1.Rows(Grid1.CurrentCell.RowIndex).Cells(1).Value
     ' Campo3 and Campo4 are cleared when their column is absent, so the caller never sees stale

@@ -67,6 +67,13 @@ Imports LanviLor
         Assert.AreEqual({"7|True"}, mudancas)
     End Sub
 
+    <Test> Public Sub MatriculaEscolhida_CodigoNumericoPreencheRetornos()
+        Dim pl As PL = Matriculas()
+        ExibeCom(pl, Sub(f) Clica(f.Grid1, 2, 1))
+        Assert.AreEqual({"3", "OLIVEIRA ANA 3", "Atv"}, New String() {pl.Retorno1 & "", pl.Retorno2, pl.Retorno3})
+        Assert.AreEqual({"7|True"}, mudancas)
+    End Sub
+
     <Test> Public Sub SairEFecharAJanela_LevantamChangeFalso()
         ExibeCom(Linhas(), Sub(f) f.mnuArqOpc(0).PerformClick())
         ExibeCom(Linhas(), Sub(f) f.Close())
