@@ -39,10 +39,6 @@ Namespace ADODB
             mCn.Open()
         End Sub
 
-        Public Sub Close()
-            mCn.Close()
-        End Sub
-
         Public Function Execute(ByVal CommandText As String, Optional ByRef RecordsAffected As Object = Nothing, Optional ByVal Options As Integer = -1) As Recordset
             Return Executa(CommandText, New Object() {}, RecordsAffected)
         End Function
