@@ -57,7 +57,8 @@ Imports LanviLor
     End Function
 
     Private Function Detalhes(ByVal codigo As String) As Integer
-        Return CInt(cn.Execute("SELECT COUNT(*) FROM CARACTERISTICA_DETALHE WHERE cadCodAssunto = 'ESTCIVIL' AND cadCodigo = '" & codigo & "'").Fields(0).Value)
+        Dim cmd As New ADODB.Command With {.ActiveConnection = cn, .CommandText = "SELECT COUNT(*) FROM CARACTERISTICA_DETALHE WHERE cadCodAssunto = 'ESTCIVIL' AND cadCodigo = ?"}
+        Return CInt(cmd.Execute(, New Object() {codigo}).Fields(0).Value)
     End Function
 
     <Test> Public Sub LinhaEscolhida_PreencheRetornosELevantaChange()
