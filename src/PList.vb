@@ -596,7 +596,7 @@ SErro:
     mnuBusca.Visible = False
     mnuOpcoes.Visible = False
     'filtro da matricula por status
-    SqlOpc = ""
+    If pAtualiza = 0 Then SqlOpc = ""
 
     mnuFiltros.Visible = False
     sTabFiltrada = ""
@@ -746,14 +746,17 @@ SErro:
       ' The first block starts at MatrInicial and uses a numeric comparison.
       SqlBloco = " AND " & PListLib.gsME & "mteNroMatrExterno >=" & lsArgIni
       If PListLib.cPLb.OpcHabilitada Then
-        ' Status '3' is dismissed; the same value shows as "Dem" in the grid.
-        SqlOpc = " AND " & PListLib.gsME & "mteUltSituacao <> '3'"
-        mnuOpcOpc(0).Checked = True
+        ' Status '3' is dismissed; the same value shows as "Dem" in the grid. An order change
+        ' (pAtualiza 1) keeps the status chosen in Opções and its check.
+        If pAtualiza = 0 Then
+          SqlOpc = " AND " & PListLib.gsME & "mteUltSituacao <> '3'"
+          mnuOpcOpc(0).Checked = True
+        End If
       Else
         mnuOpcoes.Enabled = False
       End If
       ' ModoSituacao is used as a menu index, so it must be 0, 1 or 2.
-      If PListLib.cPLb.Tipo = crEnumTipoPickList.crPLTabelaMatExtRestricao Then mnuOpcOpc(PListLib.cPLb.ModoSituacao).Checked = True
+      If PListLib.cPLb.Tipo = crEnumTipoPickList.crPLTabelaMatExtRestricao AndAlso pAtualiza = 0 Then mnuOpcOpc(PListLib.cPLb.ModoSituacao).Checked = True
     Else
       SqlBloco = ""
     End If
