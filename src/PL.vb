@@ -94,6 +94,7 @@ Imports VBLibrary.Events
                         End If
                         lTabela.MoveNext()
                     Loop
+                    lTabela.Close()
 
                 Case 1
 
@@ -110,6 +111,7 @@ Imports VBLibrary.Events
                         End If
                         lTabela.MoveNext()
                     Loop
+                    lTabela.Close()
 
                     'não deixa duplos campos numéricos
                     sSql = String.Format("SELECT DISTINCT(INSTR({0}, ' ')) AS ESPBRANCO FROM {1} {2}", pCampo, pTabela, pWhere)
@@ -124,6 +126,7 @@ Imports VBLibrary.Events
                         End If
                         lTabela.MoveNext()
                     Loop
+                    lTabela.Close()
 
 
                 Case 3
