@@ -57,9 +57,9 @@ Friend Class PList
   Private Sub sMostraTela()
     Dim iCont As Short
     'o select sempre retorna Dado 1 (codigo) e Dado 2 (descrição) do set
-    Dim ss As Boolean 'Flag que indica valor (apresenta no formato #,##0.00)
-    Dim ss1 As Boolean 'Flag que indica Doença
-    Dim ss2 As Boolean 'Flag que indica CODTUSS (procedimentos médicos)
+    Dim fValor As Boolean 'Flag que indica valor (apresenta no formato #,##0.00)
+    Dim fDoenca As Boolean 'Flag que indica Doença
+    Dim fTuss As Boolean 'Flag que indica CODTUSS (procedimentos médicos)
     Dim cDef As New DataGridViewRow
     On Error GoTo GridErro
     Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
@@ -80,16 +80,17 @@ Friend Class PList
           lsArgIni = Strings.Left(.Dado2, 25)
         End If
       End If
-      ss = False
-      If InStr(SqlPkl, "linCodLinha") <> 0 AndAlso InStr(SqlPkl, "linDenominacao") <> 0 AndAlso InStr(SqlPkl, "lprValorPassagem") <> 0 Then ss = True
-      ss1 = False
-      If InStr(SqlPkl, "sdcCodDoenca") <> 0 AndAlso InStr(SqlPkl, "sdcDenomDoenca") <> 0 Then ss1 = True
-      ss2 = False
-      If InStr(UCase(SqlPkl), "CODTUSS") <> 0 Then ss2 = True
+      fValor = False
+      If InStr(SqlPkl, "linCodLinha") <> 0 AndAlso InStr(SqlPkl, "linDenominacao") <> 0 AndAlso InStr(SqlPkl, "lprValorPassagem") <> 0 Then fValor = True
+      fDoenca = False
+      If InStr(SqlPkl, "sdcCodDoenca") <> 0 AndAlso InStr(SqlPkl, "sdcDenomDoenca") <> 0 Then fDoenca = True
+      fTuss = False
+      If InStr(UCase(SqlPkl), "CODTUSS") <> 0 Then fTuss = True
 
-      ' The layout branch is chosen by matching column names in the SQL text. ss formats a value
-      ' column, ss1 is disease and ss2 is TUSS; renaming those columns changes which loop runs.
-      If Not (ss Or ss1 Or ss2) Then
+      ' The layout branch is chosen by matching column names in the SQL text. fValor formats a
+      ' value column, fDoenca is disease and fTuss is TUSS; renaming those columns changes which
+      ' loop runs.
+      If Not (fValor Or fDoenca Or fTuss) Then
         Grid1.SuspendLayout()
         Grid1.Rows.Clear()
         Do While .RetornoSet = 0
@@ -183,7 +184,7 @@ Friend Class PList
             End If
           Else
             If C3 <> 0 Then
-              If ss Then
+              If fValor Then
                 Grid1.Rows(iCont).Cells(2).Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 ' Values are shown with two decimals and right-aligned, e.g. 1234.5 as 1,234.50.
                 Grid1.Rows(iCont).Cells(2).Value = VBLibrary.VB6Methods.Format6(.Dado3, "#,##0.00", 0, 0)
@@ -289,19 +290,19 @@ SErro:
   End Function
 
   Private Sub cmdBuscaCodigo_Click() Handles cmdBuscaCodigo.Click
-    Dim argb As String = ""
-    Dim argc As String = ""
+    Dim sCondicao As String = ""
+    Dim sConector As String = ""
     On Error Resume Next
 
     ' AND is used when a block or status clause is already present. Otherwise WHERE is used only
     ' if the word appears nowhere in the base SQL, so a WHERE inside a subquery also counts.
     If Trim(SqlBloco) <> "" Or Trim(SqlOpc) <> "" Then
-      argc = " AND "
+      sConector = " AND "
     Else
       If InStr(UCase(PListLib.cPLb.Sql), "WHERE") = 0 Then
-        argc = " WHERE "
+        sConector = " WHERE "
       Else
-        argc = " AND "
+        sConector = " AND "
       End If
     End If
 
@@ -313,127 +314,127 @@ SErro:
         ' TipoAcesso 0 uses UCASE and any other value uses UPPER. Both sides are uppercased, so
         ' the match ignores case.
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo1 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo1 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "FILIAL", "LOTACAO", "PRESTADOR_BENEFICIO", "SAU_CAD_RISCO"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo1 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo1 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       ' MATRICULA_EXTERNA and RUBRICA search fixed columns instead of Campo1.
       Case "MATRICULA_EXTERNA"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(mteNroMatrExterno ) "
+          sCondicao = " UCASE(mteNroMatrExterno ) "
         Else
-          argb = " UPPER(mteNroMatrExterno) "
+          sCondicao = " UPPER(mteNroMatrExterno) "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "RELDOC_DETAL", "RELDOC_HEADER", "RGL_HORARIO"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo1 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo1 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "RUBRICA"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(rubCodigoRubrica) "
+          sCondicao = " UCASE(rubCodigoRubrica) "
         Else
-          argb = " UPPER(rubCodigoRubrica) "
+          sCondicao = " UPPER(rubCodigoRubrica) "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "SINDICATO"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo1 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo1 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "GPRS"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo1 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo1 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "PROJETO_TIME"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo1 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo1 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "CARACTERISTICAS"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo1 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo1 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       ' SAU_DOENCA searches by code in Campo3, not Campo1.
       Case "SAU_DOENCA"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo3 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo3 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo3 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo3 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "FTRSMATR"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo1 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo1 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "SAU_TUSS"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo1 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo1 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "MULTI_CONTRATO"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo1 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo1 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "TRN_CURSO", "TRN_EVENTO"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo1 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo1 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo1 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
 
     End Select
 
 
     ' SqlOrd goes last, so the search keeps the current order and status filter.
-    SqlPkl = PListLib.cPLb.Sql & " " & SqlBloco & " " & SqlOpc & " " & argc & argb & " " & SqlOrd
+    SqlPkl = PListLib.cPLb.Sql & " " & SqlBloco & " " & SqlOpc & " " & sConector & sCondicao & " " & SqlOrd
     sMostraTela()
     frBusca.Visible = False
     Grid1.BringToFront()
   End Sub
 
   Private Sub cmdBuscaNome_Click() Handles cmdBuscaNome.Click
-    Dim argb As String = ""
-    Dim argc As String = ""
+    Dim sCondicao As String = ""
+    Dim sConector As String = ""
     On Error Resume Next
 
     If Trim(SqlBloco) <> "" Or Trim(SqlOpc) <> "" Then
-      argc = " AND "
+      sConector = " AND "
     Else
       If InStr(UCase(PListLib.cPLb.Sql), "WHERE") = 0 Then
-        argc = " WHERE "
+        sConector = " WHERE "
       Else
-        argc = " AND "
+        sConector = " AND "
       End If
     End If
     ' Index 0 gives a prefix pattern, and the other choice wraps the text on both sides. Example:
@@ -447,112 +448,112 @@ SErro:
     Select Case sTabFiltrada
       Case "BANCO_AGENCIA", "CAD_AREA"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo2 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo2 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "BENEFICIO", "BNF_BENEFICIO_PLANO", "CENTRO_CUSTO", "CES_CARGO", "GRUPO", "LINHA"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo2 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo2 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "FILIAL", "LOTACAO", "PRESTADOR_BENEFICIO", "SAU_CAD_RISCO"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo2 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo2 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "MATRICULA_EXTERNA"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(mteNomeExtenso ) "
+          sCondicao = " UCASE(mteNomeExtenso ) "
         Else
-          argb = " UPPER(mteNomeExtenso) "
+          sCondicao = " UPPER(mteNomeExtenso) "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "RELDOC_DETAL", "RELDOC_HEADER", "RGL_HORARIO"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo2 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo2 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "RUBRICA"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(rubDenominacao ) "
+          sCondicao = " UCASE(rubDenominacao ) "
         Else
-          argb = " UPPER(rubDenominacao) "
+          sCondicao = " UPPER(rubDenominacao) "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "SINDICATO"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo2 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo2 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "GPRS"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo2 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo2 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "PROJETO_TIME"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo2 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo2 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "CARACTERISTICAS"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo2 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo2 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "SAU_DOENCA"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo2 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo2 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "FTRSMATR"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo2 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo2 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "SAU_TUSS"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo2 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo2 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "MULTI_CONTRATO"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo2 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo2 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
       Case "TRN_CURSO", "TRN_EVENTO"
         If PListLib.cPLb.TipoAcesso = 0 Then
-          argb = " UCASE(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UCASE(" & PListLib.cPLb.Campo2 & ") "
         Else
-          argb = " UPPER(" & PListLib.cPLb.Campo2 & ") "
+          sCondicao = " UPPER(" & PListLib.cPLb.Campo2 & ") "
         End If
-        argb = (argb & " like '" & UCase(sArgumento) & "'")
+        sCondicao = (sCondicao & " like '" & UCase(sArgumento) & "'")
     End Select
 
-    SqlPkl = PListLib.cPLb.Sql & " " & SqlBloco & " " & SqlOpc & " " & argc & argb & " " & SqlOrd
+    SqlPkl = PListLib.cPLb.Sql & " " & SqlBloco & " " & SqlOpc & " " & sConector & sCondicao & " " & SqlOrd
     sMostraTela()
     frBusca.Visible = False
     Grid1.BringToFront()
