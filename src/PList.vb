@@ -235,7 +235,7 @@ SMostraOK:
     End If
     Me.Height = liAlturaTela
 
-    Me.MousePointer = 0  '  0   vbDefault    Default
+    Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
     Exit Sub
 ' The error is recorded on cPLb, and rows filled before the failure stay in the grid.
 GridErro:
@@ -243,7 +243,7 @@ GridErro:
     PListLib.cPLb.DescrErro = Err.Description
     PListLib.cPLb.TipoErro = CRLib80.crEnumTipoErro.crtNenhum
     PListLib.cPLb.OndeOcorreu = "Exibição da Tela"
-    Me.MousePointer = 0  '  0   vbDefault    Default
+    Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
   End Sub
 
   Private Function fCaracManut(ByVal pNomArg1 As Object) As Short
@@ -270,7 +270,7 @@ SErro:
 
   Public Function fGetParamGlobal(ByVal pNroParam As Short) As String
     On Error GoTo SErro
-    Dim sSql As String = "SELECT * FROM " & "PARAMETRO_GLOBAL WHERE parGloNroSequencial=" & pNroParam
+    Dim sSql As String = "SELECT * FROM PARAMETRO_GLOBAL WHERE parGloNroSequencial=" & pNroParam
     Dim sRetorno As String = ""
     Dim rsRet As Recordset = PListLib.cPLb.CNX.Execute(sSql, , 0)
     ' A missing row or any error returns an empty string.
@@ -572,9 +572,9 @@ SErro:
       Me.Caption = Me.Caption & " (" & PListLib.cPLb.CarAux & ")"
     End If
     ' Blocks Form_Resize until Exibe has sized the grid.
-    lfloading = CShort(-1)
+    lfloading = -1
     Me.Top = 750
-    lfOrd = CShort(0)
+    lfOrd = 0
     ' Global parameter 48 picks the starting order. Any value other than "2" means code order.
     sRet = fGetParamGlobal(48)
     If Trim(sRet) <> "2" Then sRet = "1" '"1" default setado como ordem por codigo
@@ -582,9 +582,9 @@ SErro:
   End Sub
 
   Private Sub Exibe(ByVal pOrdemExib As String, Optional ByVal pAtualiza As Integer = 0)
-    lfloading = CShort(-1)
+    lfloading = -1
     Me.Top = 100
-    lfOrd = CShort(0)
+    lfOrd = 0
     lsArgIni = ""
     lsArgFim = ""
     ' The starting width of each column comes from its title. Example: 6 characters,
@@ -809,13 +809,12 @@ SErro:
       SqlPkl = PListLib.cPLb.Sql & " " & SqlBloco & SqlOpc
     End If
 
-    Dim cPL1 As cPLBase = PListLib.cPLb
     Dim larg As Short
     Dim larg1 As Short
     Dim cDef As DataGridViewRow
     Dim coll As DataGridViewTextBoxColumn
 
-    With cPL1
+    With PListLib.cPLb
 
       .MontaSet(SqlPkl, -1)
       If .RetornoSet = 0 Then
@@ -850,7 +849,7 @@ SErro:
         If C2 < larg Then C2 = larg
 
         ' The description column is capped at 333 pixels, except for CES_CARGO and LOTACAO.
-        If sTabFiltrada <> "CES_CARGO" And sTabFiltrada <> "LOTACAO" AndAlso C2 > 333.3333333333333 Then C2 = 333
+        If sTabFiltrada <> "CES_CARGO" And sTabFiltrada <> "LOTACAO" AndAlso C2 > 333 Then C2 = 333
 
         If .TituloCol3 <> "" Then
           .PL_fGetTpTamCampo(3)
@@ -866,7 +865,7 @@ SErro:
             larg = CShort(20.0! * Me.TextWidth("0") / 15.0!)
           End If
           If C3 < larg Then C3 = larg
-          If C3 > 333.3333333333333 Then C3 = 333
+          If C3 > 333 Then C3 = 333
         End If
         If .TituloCol4 <> "" Then
           .PL_fGetTpTamCampo(4)
@@ -882,7 +881,7 @@ SErro:
             larg = CShort(20.0! * Me.TextWidth("0") / 15.0!)
           End If
           If C4 < larg Then C4 = larg
-          If C4 > 333.3333333333333 Then C4 = 333
+          If C4 > 333 Then C4 = 333
         End If
       Else
         ' With an empty set, the code column is fixed at 87 pixels and the description takes the
@@ -913,7 +912,7 @@ SErro:
     If pAtualiza = 0 Then
       ' In the condition below, And binds before Or. The 560-pixel cap applies when Tipo is
       ' non-zero, or when there is neither a third nor a fourth title.
-      larg1 = CShort((C1 + C2 + C3 + C4) + 24.333333333333332)
+      larg1 = C1 + C2 + C3 + C4 + 24
       If PListLib.cPLb.Tipo <> 0 Or PListLib.cPLb.TituloCol3 = "" And PListLib.cPLb.TituloCol4 = "" Then
         If larg1 > 560 Then larg1 = 560
       End If
@@ -942,11 +941,7 @@ SErro:
       coll.Name = "col4"
       coll.HeaderText = PListLib.cPLb.TituloCol4
       If pAtualiza = 0 Then Grid1.Columns.Add(coll)
-      If C3 <> 0 Then
-        Grid1.Columns("col4").Width = C4
-      Else
-        Grid1.Columns("col4").Width = C4
-      End If
+      Grid1.Columns("col4").Width = C4
     End If
 
     Grid1.Columns("col1").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -960,7 +955,7 @@ SErro:
       End If
     End If
 
-    lfloading = CShort(0)
+    lfloading = 0
     If pAtualiza = 0 Then
       ' cDef is only assigned when pAtualiza is 0, so this must keep the same guard.
       cDef.CreateCells(Grid1)
@@ -981,13 +976,13 @@ SErro:
   Private Sub Form_Resize() Handles MyBase.Resize
     ' lfloading is -1 during setup, so resizes are ignored until Exibe finishes. After that, the
     ' width is locked and the height may shrink but never exceed the grid content.
-    If lfloading = CShort(0) Then
+    If lfloading = 0 Then
       If Me.Width <> liLargura Then Me.Width = liLargura
-      lfloading = CShort(0)
+      lfloading = 0
       If Me.Height > offSetTela + liAlturaGrid Then Me.Height = offSetTela + liAlturaGrid
       ' Converts the client height from twips to grid pixels.
       Grid1.Height = CInt((Me.Height - offSetTela) / 15.0!)
-      lfloading = CShort(0)
+      lfloading = 0
     End If
   End Sub
 
@@ -1018,7 +1013,7 @@ SErro:
     VBLibrary.VB6Methods.DoEvents6()
     Me.Refresh()
     sMostraTela()
-    Me.MousePointer = 0  '  0   vbDefault    Default
+    Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
   End Sub
 
   Private Sub mnuOpcOpc_Click(ByRef Index As Short)
@@ -1046,7 +1041,7 @@ SErro:
 
   Private Sub mnuOrdOpc_Click(ByRef Index As Short)
     Dim strOrdem As String = ""
-    If Index = CShort(0) Then
+    If Index = 0 Then
       ' Toggling only works when both order items are enabled. A fixed Ordem of 1 or 2 disables
       ' the other item.
       If Not mnuOrdOpc(1).Enabled Then Exit Sub
