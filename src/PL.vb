@@ -4,7 +4,6 @@ Option Explicit On
 Imports System.Windows.Forms
 Imports ADODB
 Imports VBLibrary
-Imports VBLibrary.Compatibility
 Imports System.ComponentModel
 Imports VBLibrary.Events
 
@@ -372,7 +371,6 @@ Imports VBLibrary.Events
             ' Assigning the connection clears all four fields and column titles, so DBConexao must
             ' be set before Campo1-4 and TituloCol1-4. Errors in this setter are ignored by On
             ' Error Resume Next.
-            mvarCn = New ADODB.Connection
             mvarCn = value
             mvarCampo1 = ""
             mvarCampo2 = ""
